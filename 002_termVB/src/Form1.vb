@@ -224,7 +224,8 @@ Public Class Form1
             Exit Sub
         End If
 
-        Select Case ComPort
+        ' ComPort は一覧の位置(0 が COM1)
+        Select Case ComPort + 1
             Case 1
                 SerialPort1.PortName = "COM1"
             Case 2
