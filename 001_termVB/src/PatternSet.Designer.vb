@@ -14,33 +14,33 @@ Partial Class PatternSet
         'lblPattern
         '
         Me.lblPattern.AutoSize = True
-        Me.lblPattern.Location = New System.Drawing.Point(290, 16)
+        Me.lblPattern.Location = New System.Drawing.Point(330, 16)
         Me.lblPattern.Name = "lblPattern"
         Me.lblPattern.Text = "パターン"
         '
         'cmbPattern
         '
         Me.cmbPattern.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cmbPattern.Location = New System.Drawing.Point(340, 12)
+        Me.cmbPattern.Location = New System.Drawing.Point(390, 12)
         Me.cmbPattern.Name = "cmbPattern"
         Me.cmbPattern.Size = New System.Drawing.Size(130, 20)
         '
         'lblName
         '
         Me.lblName.AutoSize = True
-        Me.lblName.Location = New System.Drawing.Point(290, 43)
+        Me.lblName.Location = New System.Drawing.Point(330, 43)
         Me.lblName.Name = "lblName"
         Me.lblName.Text = "名前"
         '
         'txtName
         '
-        Me.txtName.Location = New System.Drawing.Point(340, 39)
+        Me.txtName.Location = New System.Drawing.Point(390, 39)
         Me.txtName.Name = "txtName"
         Me.txtName.Size = New System.Drawing.Size(130, 19)
         '
         'PatternSet
         '
-        Me.ClientSize = New System.Drawing.Size(482, Me.ClientSize.Height)
+        Me.ClientSize = New System.Drawing.Size(532, Me.ClientSize.Height)
         Me.Controls.Add(Me.lblPattern)
         Me.Controls.Add(Me.cmbPattern)
         Me.Controls.Add(Me.lblName)
