@@ -19,11 +19,25 @@ Public Module Ui
         Dim failure As Exception = Nothing
         Using done As New ManualResetEventSlim()
             work.Add(Sub()
+                         '答えのないダイアログで止まらないよう、10 秒後に閉じて失敗にする.
+                         Dim stuck As String = Nothing
+                         Dim watchdog As New System.Windows.Forms.Timer() With {.Interval = 10000}
+                         AddHandler watchdog.Tick, Sub()
+                                                       For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToArray()
+                                                           stuck = f.Text
+                                                           f.Close()
+                                                       Next
+                                                   End Sub
+                         watchdog.Start()
                          Try
                              body()
                          Catch ex As Exception
                              failure = ex
                          Finally
+                             watchdog.Dispose()
+                             If stuck IsNot Nothing Then
+                                 failure = New Exception("ダイアログが開いたまま: " & stuck, failure)
+                             End If
                              done.Set()
                          End Try
                      End Sub)
