@@ -93,7 +93,9 @@ Public Class Form1
             fs.Close()
         Catch ex As Exception
             MessageBox.Show("DATAファイルが作成できません。", "注意", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            RemoveHandler Me.FormClosing, AddressOf Form1_FormClosing
             Me.Close()
+            Exit Sub
         End Try
 
         ' Both files are read and written as shift-jis, and changing the encoding here needs the
@@ -148,7 +150,9 @@ Public Class Form1
             fs.Close()
         Catch ex As Exception
             MessageBox.Show("ログファイルが作成できません。", "注意", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            RemoveHandler Me.FormClosing, AddressOf Form1_FormClosing
             Me.Close()
+            Exit Sub
         End Try
 
         Using r As New System.IO.StreamReader(logPath, System.Text.Encoding.GetEncoding("shift-jis"))

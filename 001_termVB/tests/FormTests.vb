@@ -19,6 +19,22 @@ Public Class FormTests
                    Assert.Equal(New Integer() {-1, 6, 1, 0, 0, 0}, New Integer() {f.ComPort, f.ComSpeed, f.ComDataLength, f.ComStopBit, f.ComParity, f.ComXParameter})
                    Assert.True(File.Exists(Path.Combine(Ui.Folder(), "term.dat")))
                    Assert.Equal("", File.ReadAllText(Path.Combine(Ui.Folder(), "term.log")))
+
+                   'どちらかが作れない(ここでは同じ名前のフォルダーがある)なら、知らせて閉じ、term.log は書かない.
+                   Dim refused As Action(Of String, String, String) = Sub(name, dat, log)
+                                                                          Dim folder As String = Path.Combine(Ui.Folder(), name)
+                                                                          File.Delete(folder)
+                                                                          Directory.CreateDirectory(folder)
+                                                                          Try
+                                                                              Assert.Equal("注意", Ui.Answer(Sub() f = Ui.Start(dat, log), Sub(d) d.Close()).Text)
+                                                                              Assert.True(f.IsDisposed)
+                                                                          Finally
+                                                                              Directory.Delete(folder)
+                                                                          End Try
+                                                                      End Sub
+                   refused("term.dat", Nothing, "前回の履歴")
+                   Assert.Equal("前回の履歴", File.ReadAllText(Path.Combine(Ui.Folder(), "term.log"), SJis))
+                   refused("term.log", Part.Defaults, Nothing)
                End Sub)
     End Sub
 

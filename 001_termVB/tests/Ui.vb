@@ -29,11 +29,15 @@ Public Module Ui
                                                        Next
                                                    End Sub
                          watchdog.Start()
+                         '画面の処理が飲み込んだ例外も失敗にする.
+                         Dim swallowed As ThreadExceptionEventHandler = Sub(sender, e) failure = e.Exception
+                         AddHandler Application.ThreadException, swallowed
                          Try
                              body()
                          Catch ex As Exception
                              failure = ex
                          Finally
+                             RemoveHandler Application.ThreadException, swallowed
                              watchdog.Dispose()
                              If stuck IsNot Nothing Then
                                  failure = New Exception("ダイアログが開いたまま: " & stuck, failure)
@@ -55,9 +59,6 @@ Public Module Ui
 
     'term.dat と term.log を書いて(Nothing ならそのまま) Form1 を開く. args は起動時の引数.
     Public Function Start(ByVal dat As String, ByVal log As String, ByVal ParamArray args() As String) As Form1
-        If pending IsNot Nothing Then
-            pending.Dispose()
-        End If
         With term_VB.My.MyProject.Forms
             .Form1 = Nothing
             .TermSet = Nothing
@@ -86,6 +87,9 @@ Public Module Ui
     '次に開くモーダルの画面(ダイアログ、メッセージボックス)を answer で操作する. 開かなければ Nothing を返す.
     Public Function Answer(ByVal click As Action, ByVal answerWith As Action(Of Form)) As Form
         Dim shown As Form = Nothing
+        If pending IsNot Nothing Then
+            pending.Dispose()
+        End If
         pending = New System.Windows.Forms.Timer() With {.Interval = 50}
         AddHandler pending.Tick, Sub()
                                      For Each f As Form In Application.OpenForms

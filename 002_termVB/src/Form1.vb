@@ -106,7 +106,9 @@ Public Class Form1
             registryFs.Close()
         Catch ex As Exception
             MessageBox.Show("DATAファイルが作成できません。", "注意", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            RemoveHandler Me.FormClosing, AddressOf Form1_FormClosing
             Me.Close()
+            Exit Sub
         End Try
 
         ' DATAファイルの読込み
@@ -137,7 +139,9 @@ Public Class Form1
             registryFs.Close()
         Catch ex As Exception
             MessageBox.Show("ログファイルが作成できません。", "注意", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            RemoveHandler Me.FormClosing, AddressOf Form1_FormClosing
             Me.Close()
+            Exit Sub
         End Try
 
         ' LOGファイルの読込み
