@@ -392,7 +392,7 @@ Public Class Form1
                 text = SerialPort1.ReadTo(nlReceive)
                 'テキストが取得できた場合は表示する.
                 If text IsNot Nothing Then
-                    TextBox2.Text = TextBox2.Text & text & vbCrLf
+                    Me.BeginInvoke(New Action(Of String)(Sub(line) TextBox2.Text = TextBox2.Text & line & vbCrLf), text)
                 End If
             Catch ex As Exception
                 Exit Do

@@ -94,7 +94,7 @@ Public Class PartTests
                    Using peer As New Ui.Peer("COM3")
                        f.mnuFileConnect.PerformClick()
                        peer.Port.Write("ABC" & vbCr & "DEF" & vbCr)
-                       'Windows では受信スレッドが次の行を待ち続ける. ここでは待ちを区切り、同じスレッドで終える.
+                       'Windows では受信スレッドが次の行を待ち続ける. ここでは待ちを区切り、受信スレッドを終える.
                        f.SerialPort1.ReadTimeout = 300
                        Ui.RaiseDataReceived(f, 8)
                        Assert.Equal("前" & vbCrLf & "ABC" & vbCrLf & "DEF" & vbCrLf, f.TextBox2.Text)

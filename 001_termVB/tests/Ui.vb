@@ -111,7 +111,8 @@ Public Module Ui
         Return shown
     End Function
 
-    '相手側が書いた count バイトが届いてから、Windows のように DataReceived を起こす(Mono は起こさない).
+    '相手側が書いた count バイトが届いてから、Windows のように別のスレッドで DataReceived を起こし(Mono は起こさない)、
+    '終わるまで画面のメッセージを処理する. デバッガーの下のように、別のスレッドからの画面の操作は例外にする.
     Public Sub RaiseDataReceived(ByVal f As Form1, ByVal count As Integer)
         For i As Integer = 1 To 100
             If f.SerialPort1.BytesToRead >= count Then
@@ -119,10 +120,26 @@ Public Module Ui
             End If
             Thread.Sleep(30)
         Next
+        Control.CheckForIllegalCrossThreadCalls = True
         Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim e As Object = Activator.CreateInstance(GetType(SerialDataReceivedEventArgs), flags, Nothing, New Object() {SerialData.Chars}, Nothing)
-        GetType(SerialPort).GetMethod("OnDataReceived", flags, Nothing, New Type() {GetType(SerialDataReceivedEventArgs)}, Nothing) _
-            .Invoke(f.SerialPort1, New Object() {e})
+        Dim failure As Exception = Nothing
+        Dim t As New Thread(Sub()
+                                Try
+                                    GetType(SerialPort).GetMethod("OnDataReceived", flags, Nothing, New Type() {GetType(SerialDataReceivedEventArgs)}, Nothing) _
+                                        .Invoke(f.SerialPort1, New Object() {e})
+                                Catch ex As Exception
+                                    failure = ex
+                                End Try
+                            End Sub)
+        t.Start()
+        Do
+            Application.DoEvents()
+        Loop Until t.Join(20)
+        Application.DoEvents()
+        If failure IsNot Nothing Then
+            Throw failure
+        End If
     End Sub
 
     'stubs/nullmodem.sh でつないだ相手側の機器.

@@ -394,19 +394,21 @@ Public Class Form1
 
         Try
             ' ReadLine waits for the port's NewLine, which the designer leaves at its default line
-            ' feed, and returns the text without it.
-            sbuffer = SerialPort1.ReadLine
+            ' feed, and returns the text without it, so the line feed is put back. Every line
+            ' already received is read in this event.
+            Do
+                sbuffer = SerialPort1.ReadLine
 
-            If Not sbuffer Is Nothing Then
-                Select Case NewLine_Receive
-                    Case 0 : TextBox2.Text = TextBox2.Text + sbuffer + Chr(10)
-                    Case 1 : TextBox2.Text = TextBox2.Text + sbuffer
-                    Case Else : TextBox2.Text = TextBox2.Text + sbuffer
-                End Select
-            End If
+                If Not sbuffer Is Nothing Then
+                    Select Case NewLine_Receive
+                        Case 0 : Me.BeginInvoke(New Action(Of String)(Sub(s) TextBox2.Text = TextBox2.Text + s), sbuffer + Chr(10))
+                        Case 1 : Me.BeginInvoke(New Action(Of String)(Sub(s) TextBox2.Text = TextBox2.Text + s), sbuffer + Chr(10))
+                        Case Else : Me.BeginInvoke(New Action(Of String)(Sub(s) TextBox2.Text = TextBox2.Text + s), sbuffer + Chr(10))
+                    End Select
+                End If
+            Loop While SerialPort1.BytesToRead > 0
 
         Catch ex As Exception
-            TextBox2.Text = "abcdefg"
         End Try
 
     End Sub
@@ -430,8 +432,8 @@ Public Class Form1
             If Not sbuffer Is Nothing Then
                 Select Case NewLine_Receive
                     Case 0 : TextBox2.Text = TextBox2.Text + sbuffer + Chr(10)
-                    Case 1 : TextBox2.Text = TextBox2.Text + sbuffer
-                    Case Else : TextBox2.Text = TextBox2.Text + sbuffer
+                    Case 1 : TextBox2.Text = TextBox2.Text + sbuffer + Chr(10)
+                    Case Else : TextBox2.Text = TextBox2.Text + sbuffer + Chr(10)
                 End Select
             End If
 

@@ -70,17 +70,19 @@ Public Class PartTests
                End Sub)
     End Sub
 
-    '受信: 1行(LF まで)を読み、受信時改行コードが CR なら LF を足して履歴に加える.
+    '受信: 届いている行(LF まで)をすべて読み、LF を戻して履歴に加える. 読めなければ履歴はそのまま.
     <Fact>
-    Public Sub ReceivedLineIsAppended()
+    Public Sub ReceivedLinesAreAppended()
         Ui.Run(Sub()
-                   Dim f As Form1 = Ui.Start("2,6,1,0,0,0" & vbCrLf & "0,1,0,0", "前" & vbCrLf)
+                   Dim f As Form1 = Ui.Start("2,6,1,0,0,0" & vbCrLf & "1,1,0,0", "前" & vbCrLf)
                    Using peer As New Ui.Peer("COM3")
                        f.mnuFileConnect.PerformClick()
                        peer.Received(Greeting.Length)
-                       peer.Port.Write("ABC" & vbCrLf)
-                       Ui.RaiseDataReceived(f, 5)
-                       Assert.Equal("前" & vbCrLf & "ABC" & vbCrLf, f.TextBox2.Text)
+                       peer.Port.Write("ABC" & vbCrLf & "DEF" & vbCrLf & "GH")
+                       '行の途中で止まる. Windows では続きを待ち続ける. ここでは待ちを区切って読めなかったことにする.
+                       f.SerialPort1.ReadTimeout = 300
+                       Ui.RaiseDataReceived(f, 12)
+                       Assert.Equal("前" & vbCrLf & "ABC" & vbCrLf & "DEF" & vbCrLf, f.TextBox2.Text)
                    End Using
                End Sub)
     End Sub
