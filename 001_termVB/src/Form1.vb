@@ -410,9 +410,9 @@ Public Class Form1
 
         '送信
         Try
-            ' Write errors are ignored, so a failed send shows nothing.
             SerialPort1.Write(TextBox1.Text & nlTransmit)
         Catch ex As Exception
+            MessageBox.Show("送信できません。", "注意", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
     End Sub

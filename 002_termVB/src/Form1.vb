@@ -462,6 +462,7 @@ Public Class Form1
             End Select
 
         Catch ex As Exception
+            MessageBox.Show("送信できません。", "注意", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
     End Sub
