@@ -123,26 +123,26 @@ Public Class Form1
             indexStr = ""
         End Try
 
-        Dim nlLine As Integer
         Dim comLine As Integer
+        Dim nlLine As Integer
         If indexStr <> "" Then
             If 1 <= index AndAlso index <= 20 Then
-                ' nlLine picks the port-settings line and comLine the line-ending line, the order
+                ' comLine picks the port-settings line and nlLine the line-ending line, the order
                 ' ComSet takes them; for index 3 that is dat(16) for the six port fields and
                 ' dat(17) for the two line-ending fields.
-                nlLine = 5 * index + 1
-                comLine = 5 * index + 2
+                comLine = 5 * index + 1
+                nlLine = 5 * index + 2
             Else
-                nlLine = 0
-                comLine = 1
+                comLine = 0
+                nlLine = 1
             End If
         Else
-            nlLine = 0
-            comLine = 1
+            comLine = 0
+            nlLine = 1
         End If
 
         '通信設定を有効にする.
-        ComSet(dat(nlLine), dat(comLine))
+        ComSet(dat(comLine), dat(nlLine))
 
         Try
             ' Creates an empty log on first run so the read below has a file.
