@@ -102,8 +102,8 @@ Public Class Form1
         Try
             ' Opening with OpenOrCreate and closing at once creates an empty file on first run, so
             ' the StreamReader below has a file to open.
-            Dim registryFs As New FileStream(datPath, FileMode.OpenOrCreate)
-            registryFs.Close()
+            Dim fs As New FileStream(datPath, FileMode.OpenOrCreate)
+            fs.Close()
         Catch ex As Exception
             MessageBox.Show("DATAファイルが作成できません。", "注意", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             RemoveHandler Me.FormClosing, AddressOf Form1_FormClosing
@@ -135,8 +135,8 @@ Public Class Form1
 
         ' LOGファイルの存在を確認する
         Try
-            Dim registryFs As New FileStream(logPath, FileMode.OpenOrCreate)
-            registryFs.Close()
+            Dim fs As New FileStream(logPath, FileMode.OpenOrCreate)
+            fs.Close()
         Catch ex As Exception
             MessageBox.Show("ログファイルが作成できません。", "注意", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             RemoveHandler Me.FormClosing, AddressOf Form1_FormClosing
