@@ -468,11 +468,11 @@ Public Class Form1
         '通信設定
         Dim strCom() As String = Nothing
         Dim SplitChar As String
-        Dim haba() As Char
+        Dim delimChars() As Char
         SplitChar = ","
-        haba = SplitChar.ToCharArray
+        delimChars = SplitChar.ToCharArray
         'スプリットする
-        strCom = line1.Split(haba, 6)
+        strCom = line1.Split(delimChars, 6)
 
         Me.ComPort = Integer.Parse(strCom(0))
         Me.ComSpeed = Integer.Parse(strCom(1))
@@ -484,7 +484,7 @@ Public Class Form1
         '改行コード
         Dim strNewLine() As String = Nothing
         'スプリットする
-        strNewLine = line2.Split(haba, 2)
+        strNewLine = line2.Split(delimChars, 2)
 
         Me.NewLine_Receive = Integer.Parse(strNewLine(0))
         Me.NewLine_Transmit = Integer.Parse(strNewLine(1))

@@ -554,29 +554,29 @@ Public Class Form1
     End Sub
 
     Private Sub ComSet(ByVal line1 As String, ByVal line2 As String)
-        Dim delimStr As Char()
-        Dim sw As String()
-        sw = Nothing
+        Dim delimChars As Char()
+        Dim com1 As String()
+        com1 = Nothing
 
         ' com1.dat
-        delimStr = ",".ToCharArray
+        delimChars = ",".ToCharArray
         ' Split is limited to six fields, so extra commas stay in the last field and make its
         ' Parse throw. Fewer than six fields or a non-number also throws, and nothing here catches
-        ' it. For example, "1,6,1,0,0,0,9" leaves "0,9" in sw(5). The split of line2 below behaves
+        ' it. For example, "1,6,1,0,0,0,9" leaves "0,9" in com1(5). The split of line2 below behaves
         ' the same way with four fields.
-        sw = line1.Split(delimStr, 6)
+        com1 = line1.Split(delimChars, 6)
 
-        ComPort = Integer.Parse(sw(0))
-        ComSpeed = Integer.Parse(sw(1))
-        ComDataLength = Integer.Parse(sw(2))
-        ComStopBit = Integer.Parse(sw(3))
-        ComParity = Integer.Parse(sw(4))
-        ComXParameter = Integer.Parse(sw(5))
+        ComPort = Integer.Parse(com1(0))
+        ComSpeed = Integer.Parse(com1(1))
+        ComDataLength = Integer.Parse(com1(2))
+        ComStopBit = Integer.Parse(com1(3))
+        ComParity = Integer.Parse(com1(4))
+        ComXParameter = Integer.Parse(com1(5))
 
         ' com2.dat
         Dim com2 As String()
         com2 = Nothing
-        com2 = line2.Split(delimStr, 4)
+        com2 = line2.Split(delimChars, 4)
 
         NewLine_Receive = Integer.Parse(com2(0))
         NewLine_Transmit = Integer.Parse(com2(1))
