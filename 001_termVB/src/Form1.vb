@@ -212,7 +212,7 @@ Public Class Form1
     Private Sub FileConnect()
         '未設定処理.
         If ComPort = -1 Then
-            Dim r As DialogResult = MessageBox.Show("COMポートを設定してください。", "接続", MessageBoxButtons.OK)
+            MessageBox.Show("COMポートを設定してください。", "接続", MessageBoxButtons.OK)
             Exit Sub
         End If
 

@@ -217,11 +217,9 @@ Public Class Form1
     ' FileConnectサブルーチン
     Private Sub FileConnect()
 
-        Dim msg As DialogResult
-
         ' 通信設定の確認
         If ComPort = -1 Then
-            msg = MessageBox.Show( _
+            MessageBox.Show( _
                 "COMポートを設定してください。", _
                 "接続", _
                 MessageBoxButtons.OK)
