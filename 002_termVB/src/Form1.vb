@@ -383,6 +383,7 @@ Public Class Form1
     Private Sub SerialPort1_DataReceived(ByVal sender As System.Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
         Dim sbuffer As String
         Dim snewline As String
+        Dim append As New Action(Of String)(Sub(s) TextBox2.Text = TextBox2.Text + s)
 
         Select Case NewLine_Receive
             Case 0 : snewline = Chr(13)
@@ -399,9 +400,9 @@ Public Class Form1
 
                 If Not sbuffer Is Nothing Then
                     Select Case NewLine_Receive
-                        Case 0 : Me.BeginInvoke(New Action(Of String)(Sub(s) TextBox2.Text = TextBox2.Text + s), sbuffer + Chr(10))
-                        Case 1 : Me.BeginInvoke(New Action(Of String)(Sub(s) TextBox2.Text = TextBox2.Text + s), sbuffer + Chr(10))
-                        Case Else : Me.BeginInvoke(New Action(Of String)(Sub(s) TextBox2.Text = TextBox2.Text + s), sbuffer + Chr(10))
+                        Case 0 : Me.BeginInvoke(append, sbuffer + Chr(10))
+                        Case 1 : Me.BeginInvoke(append, sbuffer + Chr(10))
+                        Case Else : Me.BeginInvoke(append, sbuffer + Chr(10))
                     End Select
                 End If
             Loop While SerialPort1.BytesToRead > 0
