@@ -21,7 +21,7 @@ Public Class PartTests
     <Fact>
     Public Sub SettingsOkStoresAndApplies()
         Ui.Run(Sub()
-                   Dim f As Form1 = Ui.Start("0,6,1,0,0,0" & vbCrLf & "1,1,0,0", "")
+                   Dim f As Form1 = Ui.Start("0,6,1,0,0,0" & vbCrLf & NewLines, "")
                    Dim shownPort As Integer = -1
                    Ui.Answer(AddressOf f.mnuToolSet.PerformClick, Sub(d)
                                                                     Dim t As TermSet = CType(d, TermSet)
@@ -74,7 +74,7 @@ Public Class PartTests
     <Fact>
     Public Sub ReceivedLinesAreAppended()
         Ui.Run(Sub()
-                   Dim f As Form1 = Ui.Start("2,6,1,0,0,0" & vbCrLf & "1,1,0,0", "前" & vbCrLf)
+                   Dim f As Form1 = Ui.Start("2,6,1,0,0,0" & vbCrLf & NewLines, "前" & vbCrLf)
                    Using peer As New Ui.Peer("COM3")
                        f.mnuFileConnect.PerformClick()
                        peer.Received(Greeting.Length)
